@@ -312,7 +312,7 @@ Partial Module Main
                         ' not found.
                         strtext2 = InStr((strtext + 1), oSheet1.Cells(introwcount3, 21).Value, "|")
                         If strtext2 - (strtext + 4) > 0 Then
-                            strtextout = Mid(oSheet1.Cells(introwcount3, 21).Value, strtext + 4, strtext2 - 1 - (strtext + 4))
+                            strtextout = Mid(oSheet1.Cells(introwcount3, 21).Value, strtext + 4, strtext2 - (strtext + 4))
                             oSheet13.Cells(introwcount3, 10).Value = strtextout
                         End If
                     End If
@@ -341,7 +341,7 @@ Partial Module Main
                     If strtext > 0 Then
                         strtext2 = InStr((strtext + 1), oSheet1.Cells(introwcount3, 21).Value, "|")
                         If strtext2 - (strtext + 4) > 0 Then
-                            strtextout = Mid(oSheet1.Cells(introwcount3, 21).Value, strtext + 4, strtext2 - 1 - (strtext + 4))
+                            strtextout = Mid(oSheet1.Cells(introwcount3, 21).Value, strtext + 4, strtext2 - (strtext + 4))
                             oSheet14.Cells(introwcount3, 10).Value = strtextout
                         End If
                     End If

@@ -18,7 +18,7 @@ Partial Module Main
     Private Msg As Object, Style As Object, Title As Object, Response As Object
 
     Sub PushBOMtoEXCEL()
-        oInvApp = System.Runtime.InteropServices.Marshal.GetActiveObject("Inventor.Application")
+        oInvApp = AddinGlobal.InventorApp
         oInvAssDoc = oInvApp.ActiveDocument
         embedfile = oInvAssDoc.ReferencedOLEFileDescriptors.Count
         embedfileexist = -1

@@ -22,6 +22,8 @@ Partial Class StartScreen
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
+        Me.imIndex = New System.Windows.Forms.ImageList(Me.components)
         Me.lbProject = New System.Windows.Forms.ListBox
         Me.lbAssemblys = New System.Windows.Forms.ListBox
         Me.lbParts = New System.Windows.Forms.ListBox
@@ -255,4 +257,5 @@ Partial Class StartScreen
     Friend WithEvents txtFileName As System.Windows.Forms.TextBox
     Friend WithEvents txtDescription As System.Windows.Forms.TextBox
     Friend WithEvents txtPartNumber As System.Windows.Forms.TextBox
+    Friend WithEvents imIndex As System.Windows.Forms.ImageList
 End Class

@@ -23,10 +23,8 @@ Public Class StartScreen
         ' Must run before UpdateDirList, which calls dirListBox.Open on the object created here.
         otherstuff()
 
-        ' Attaches to a running Inventor instance; with none running this throws a COMException.
-        oInventorApplication = _
-        System.Runtime.InteropServices.Marshal.GetActiveObject _
-        ("Inventor.Application")
+        ' The application that the host handed to the add-in's Activate.
+        oInventorApplication = AddinGlobal.InventorApp
         oDesignProjectMgr = oInventorApplication.DesignProjectManager
 
         pThumbnailProvider = New InventorThumbnailViewLib.ThumbnailProvider
@@ -212,6 +210,22 @@ Public Class StartScreen
         ' As in the assemblies handler, the other lists' handlers clear this list, so the saved
         ' name is reselected.
         lbDrawing.SelectedItem = drawingname
+    End Sub
+
+    Private Sub btnLoad_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnLoad.Click
+        ' Opens the file selected in whichever list holds a selection, as that list's double-click
+        ' does.
+        If lbAssemblys.SelectedIndex >= 0 Then
+            lbAssemblys_DoubleClick(sender, e)
+        ElseIf lbParts.SelectedIndex >= 0 Then
+            lbParts_DoubleClick(sender, e)
+        ElseIf lbDrawing.SelectedIndex >= 0 Then
+            lbDrawing_DoubleClick(sender, e)
+        End If
+    End Sub
+
+    Private Sub btnClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClose.Click
+        Me.Close()
     End Sub
 
     Private Sub ShowThumbnail(ByVal CurrentFileName As String)

@@ -34,7 +34,7 @@ Public Class formPropertyEntry
     Dim invApp As Inventor.Application
     Dim m_doc As Inventor.Document
     Private Sub formPropertyEntry_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        invApp = Runtime.InteropServices.Marshal.GetActiveObject("Inventor.Application")
+        invApp = AddinGlobal.InventorApp
         m_doc = invApp.ActiveEditDocument
 
         Me.Text = "iPropertys of: " & m_doc.DisplayName

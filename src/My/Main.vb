@@ -24,9 +24,8 @@ Partial Module Main
 
         Dim invApp As Inventor.Application
 
-        ' This attaches to an already running Inventor session. GetActiveObject throws a
-        ' COMException when none is registered.
-        invApp = System.Runtime.InteropServices.Marshal.GetActiveObject("Inventor.Application")
+        ' The application that the host handed to the add-in's Activate.
+        invApp = AddinGlobal.InventorApp
 
         ' With no document open, ActiveDocument is Nothing and the Add call below fails.
         Dim doc As Inventor.Document = invApp.ActiveDocument
