@@ -73,4 +73,15 @@ Public Class BomExportTests
         Assert.Equal("RAL 5010", book.Worksheets("Paint").Cells(2, 10).Value)
     End Sub
 
+    <Fact>
+    Sub ASecondRunReplacesTheListOnYesAndKeepsItOnNo()
+        Dim app As Inventor.Application = StartInventor()
+        Export(app).Worksheets("BOM_Data").Cells(5, 2).Value = "edited"
+        AnswerMessageBox("No")
+        Assert.Equal("edited", Export(app).Worksheets("BOM_Data").Cells(5, 2).Value)
+        AnswerMessageBox("Yes")
+        Assert.Equal("done", Export(app).Worksheets("BOM_Data").Cells(5, 2).Value)
+        Assert.Equal(1, app.ActiveDocument.ReferencedOLEFileDescriptors.Count)
+    End Sub
+
 End Class

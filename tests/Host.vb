@@ -61,4 +61,15 @@ Module Host
         Assert.True(acted, "The command showed no " & GetType(TForm).Name)
         If failure IsNot Nothing Then Throw New Exception("While the form was shown", failure)
     End Sub
+    ''' <summary>Clicks the named button of the next message box that the command shows.</summary>
+    Sub AnswerMessageBox(ByVal answer As String)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+                                   If box Is Nothing Then Return
+                                   timer.Dispose()
+                                   box.Controls.OfType(Of Button)().Single(Function(b) b.Text = answer).PerformClick()
+                               End Sub
+        timer.Start()
+    End Sub
 End Module

@@ -22,6 +22,8 @@ Public Class PropertyEntryTests
                 form.rbSawCut.Checked = True
                 form.rbPurchase.Checked = True
                 form.txtVendor.Text = "Sheetco"
+                form.cbMaterial.Text = "Aluminium"
+                AnswerMessageBox("OK")
                 form.cmdApply.PerformClick()
             End Sub)
         Dim plate As Inventor.Document = app.ActiveDocument
@@ -34,6 +36,7 @@ Public Class PropertyEntryTests
         Assert.Equal("|MA;drill 4x||WE;tack|", reopened.PropertySets("Inventor Summary Information")("Comments").Value)
         Assert.Equal("SC", reopened.PropertySets("Inventor Document Summary Information")("Category").Value)
         Assert.Equal(Inventor.BOMStructureEnum.kPurchasedBOMStructure, reopened.ComponentDefinition.BOMStructure)
+        Assert.Equal("Aluminium", Track(reopened, "Material"))
     End Sub
 
     <Fact>
@@ -76,7 +79,7 @@ Public Class PropertyEntryTests
     End Sub
 
     <Fact>
-    Sub AnAssemblyHidesMaterialAndRoughCut()
+    Sub AnAssemblyHidesMaterialAndRoughCutAndOpensItsDrawing()
         Dim app As Inventor.Application = StartInventor()
         RunModal(Of formPropertyEntry)(app, "Frame.iam", "iPropEnter",
             Sub(form)
@@ -84,7 +87,10 @@ Public Class PropertyEntryTests
                 Assert.False(form.cbMaterial.Visible)
                 Assert.False(form.grpRoughCut.Visible)
                 Assert.True(form.grpFile.Visible)
+                form.cmdCallDrawing.PerformClick()
             End Sub)
+        Assert.Equal(Path.Combine(Workspace, "Alpha", "Frame.idw"), app.ActiveDocument.FullFileName)
+        Assert.Equal(Inventor.DocumentTypeEnum.kDrawingDocumentObject, app.ActiveDocumentType)
     End Sub
 
 End Class
