@@ -12,19 +12,16 @@ Namespace Microsoft.Office.Interop.Excel
     End Enum
 
     Public Enum XlYesNoGuess
-        xlGuess = 0
         xlYes = 1
         xlNo = 2
     End Enum
 
     Public Enum XlSortOrientation
         xlSortColumns = 1
-        xlSortRows = 2
     End Enum
 
     Public Enum XlSortDataOption
         xlSortNormal = 0
-        xlSortTextAsNumbers = 1
     End Enum
 
     Public Enum XlBordersIndex
@@ -59,7 +56,7 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Public Shared Function FromXml(ByVal xml As XElement) As Workbook
+        Friend Shared Function FromXml(ByVal xml As XElement) As Workbook
             Dim book As New Workbook
             For Each sheetXml As XElement In xml.<ss:Worksheet>
                 Dim sheet As New Worksheet(book, sheetXml.@ss:Name)
@@ -81,7 +78,7 @@ Namespace Microsoft.Office.Interop.Excel
             Return book
         End Function
 
-        Public Function ToXml() As XElement
+        Friend Function ToXml() As XElement
             Return <ss:Workbook><%= m_Sheets.Select(Function(sheet) sheet.ToXml()) %></ss:Workbook>
         End Function
     End Class

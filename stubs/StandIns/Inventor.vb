@@ -21,8 +21,7 @@ Namespace Inventor
     End Class
 
     Public Enum InterfaceStyleEnum
-        kClassicInterface = 1
-        kRibbonInterface = 2
+        kRibbonInterface = 1
     End Enum
 
     Public Enum CommandTypesEnum
@@ -51,7 +50,6 @@ Namespace Inventor
 
     Public Enum OLEDocumentTypeEnum
         kOLEDocumentEmbeddingObject = 1
-        kOLEDocumentLinkObject = 2
     End Enum
 
     Public Class Application
@@ -103,15 +101,13 @@ Namespace Inventor
         Public Overloads Function Add(ByVal DisplayName As String, ByVal InternalName As String, ByVal ClientId As String,
                                       Optional ByVal TargetControlInternalName As String = "",
                                       Optional ByVal InsertBeforeTargetControl As Boolean = False) As RibbonPanel
-            Dim panel As New RibbonPanel With {.DisplayName = DisplayName, .InternalName = InternalName}
+            Dim panel As New RibbonPanel
             MyBase.Add(panel)
             Return panel
         End Function
     End Class
 
     Public Class RibbonPanel
-        Public Property DisplayName As String
-        Public Property InternalName As String
         Public ReadOnly Property CommandControls As New CommandControls
     End Class
 
