@@ -158,6 +158,7 @@ Public Class StartScreen
         Dim path As String
         path = dirListBox.SelectedNode.FullPath & "/" & lbAssemblys.SelectedItem
         ShowThumbnail(path)
+        ShowiProp(path)
         lbParts.ClearSelected()
         lbDrawing.ClearSelected()
         ' ClearSelected on the other lists can raise their SelectedIndexChanged handlers, which
@@ -178,6 +179,7 @@ Public Class StartScreen
         Dim path As String
         path = dirListBox.SelectedNode.FullPath & "/" & lbParts.SelectedItem
         ShowThumbnail(path)
+        ShowiProp(path)
         lbAssemblys.ClearSelected()
         lbDrawing.ClearSelected()
         ' As in the assemblies handler, the other lists' handlers clear this list, so the saved
@@ -205,6 +207,7 @@ Public Class StartScreen
         Dim path As String
         path = dirListBox.SelectedNode.FullPath & "/" & lbDrawing.SelectedItem
         ShowThumbnail(path)
+        ShowiProp(path)
         lbAssemblys.ClearSelected()
         lbParts.ClearSelected()
         ' As in the assemblies handler, the other lists' handlers clear this list, so the saved
@@ -242,8 +245,11 @@ Public Class StartScreen
 
     Private Sub ShowiProp(ByVal CurrentFileName As String)
         If System.IO.File.Exists(CurrentFileName) Then
-            Dim BB As Document = CObj(CurrentFileName)
+            ' Opened without showing it, so the active document stays as it is.
+            Dim BB As Document = oInventorApplication.Documents.Open(CurrentFileName, False)
             txtFileName.Text = CurrentFileName
+            txtDescription.Text = BB.PropertySets.Item("Design Tracking Properties").Item("Description").Value
+            txtPartNumber.Text = BB.PropertySets.Item("Design Tracking Properties").Item("Part Number").Value
         End If
     End Sub
 

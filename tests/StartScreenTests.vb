@@ -20,6 +20,12 @@ Public Class StartScreenTests
                 Assert.Equal({"Bolt.ipt", "Plate.ipt", "Tube.ipt"}, Names(screen.lbParts))
                 Assert.Equal({"Frame.idw", "Plate.idw"}, Names(screen.lbDrawing))
 
+                screen.lbParts.SelectedItem = "Plate.ipt"
+                Assert.Equal(Path.Combine(Workspace, "Alpha") & "/Plate.ipt", screen.txtFileName.Text)
+                Assert.Equal("Base plate", screen.txtDescription.Text)
+                Assert.Equal("PL-10", screen.txtPartNumber.Text)
+                Assert.Null(app.ActiveDocument)
+
                 screen.lbProject.SelectedItem = "Beta"
                 Assert.Equal("Beta", app.DesignProjectManager.ActiveDesignProject.Name)
                 Assert.Equal({"Shaft.ipt"}, Names(screen.lbParts))
