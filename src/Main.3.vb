@@ -24,7 +24,7 @@ Partial Module Main
         Dim intRowCount0 As Integer
         Dim strFinalCode, strFinalField, strFinalField2, strFinalField3, strFinalField4, strFinalField5, strFinalField6, Separator As String
         Dim intFindLenght As Integer
-        Dim intRowCount, introwcount3, introwcount5, introwcount7, introwcount8, introwcount9, introwcount10, introwcount12, introwcount13, introwcount14, intcolumn As Integer
+        Dim intRowCount, introwcount3, introwcount5, introwcount7, introwcount8, introwcount9, introwcount10, introwcount12, introwcount13, introwcount14, introwcount15, intcolumn As Integer
         Dim strtext, strtext2 As Integer
         Dim strtextout As String
         Dim linkPath As Object
@@ -440,6 +440,7 @@ Partial Module Main
         introwcount12 = 0
         introwcount13 = 0
         introwcount14 = 0
+        introwcount15 = 0
 
         For introwcount3 = 2 To intRowCount0 + 1
             ' A non-empty column 2 marks the rows written to a list in step 1. Column 1 takes the
@@ -485,6 +486,11 @@ Partial Module Main
                 oSheet13.Cells(introwcount3, 1).Value = oSheet8.Cells(introwcount3, 1).Value
                 oSheet13.Cells(introwcount3, 8).Value = oSheet9.Cells(introwcount3, 2).Value
                 introwcount14 = introwcount14 + 1
+            End If
+            If oSheet14.Cells(introwcount3, 2).Value <> "" Then
+                oSheet14.Cells(introwcount3, 1).Value = oSheet8.Cells(introwcount3, 1).Value
+                oSheet14.Cells(introwcount3, 8).Value = oSheet9.Cells(introwcount3, 2).Value
+                introwcount15 = introwcount15 + 1
             End If
             oSheet10.Cells(5, 3).Value = introwcount3
         Next introwcount3
@@ -631,6 +637,17 @@ Partial Module Main
                 oSheet13.Cells(introwcount3 - 1, 1).Value = oSheet13.Cells(introwcount3 - 1, 1).Value + oSheet13.Cells(introwcount3, 1).Value
                 oSheet13.Cells(introwcount3 - 1, 8).Value = oSheet13.Cells(introwcount3 - 1, 8).Value & " ; " & oSheet13.Cells(introwcount3, 8).Value
                 oSheet13.Rows(introwcount3).Delete
+                introwcount3 = introwcount3 - 1
+            End If
+            oSheet10.Cells(5, 3).Value = introwcount3
+        Next introwcount3
+
+        ' Merge duplicate rows in Paint List
+        For introwcount3 = 3 To introwcount15 + 1
+            If oSheet14.Cells(introwcount3, 2).Value <> "" And oSheet14.Cells(introwcount3, 2).Value = oSheet14.Cells(introwcount3 - 1, 2).Value Then
+                oSheet14.Cells(introwcount3 - 1, 1).Value = oSheet14.Cells(introwcount3 - 1, 1).Value + oSheet14.Cells(introwcount3, 1).Value
+                oSheet14.Cells(introwcount3 - 1, 8).Value = oSheet14.Cells(introwcount3 - 1, 8).Value & " ; " & oSheet14.Cells(introwcount3, 8).Value
+                oSheet14.Rows(introwcount3).Delete
                 introwcount3 = introwcount3 - 1
             End If
             oSheet10.Cells(5, 3).Value = introwcount3

@@ -70,7 +70,11 @@ Public Class BomExportTests
         Assert.Equal({"AR-200", Nothing}, Column(book.Worksheets("Assem_BOM"), 2, 3))
         Assert.Equal({"AR-200", Nothing}, Column(book.Worksheets("Welding_Assem_BOM"), 2, 3))
         Assert.Equal("galvanize", book.Worksheets("EXTERNAL-STEP").Cells(2, 10).Value)
-        Assert.Equal("RAL 5010", book.Worksheets("Paint").Cells(2, 10).Value)
+        Dim paint As Worksheet = book.Worksheets("Paint")
+        Assert.Equal({"PL-10", Nothing}, Column(paint, 2, 3))
+        Assert.Equal(4.0, paint.Cells(2, 1).Value)
+        Assert.Equal(" ; AR-200", paint.Cells(2, 8).Value)
+        Assert.Equal("RAL 5010", paint.Cells(2, 10).Value)
     End Sub
 
     <Fact>
