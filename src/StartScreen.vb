@@ -76,7 +76,7 @@ Public Class StartScreen
         lbParts.Items.Clear()
         lbDrawing.Items.Clear()
 
-        ' Any error ends the listing silently, and the lists stay empty or partly filled.
+        ' Any error ends the listing with a message, and the lists stay empty or partly filled.
         Try
             Dim aryFi() As IO.FileInfo
             Dim fi As IO.FileInfo
@@ -102,7 +102,8 @@ Public Class StartScreen
             Next
 
 
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information)
         End Try
     End Sub
 

@@ -48,11 +48,16 @@ Public Class clsDirListBox
         node.EnsureVisible()
     End Sub
 
+    ''' <summary>A folder that cannot be read gets no subfolders; the screen reports it when it lists the files.</summary>
     Private Sub AddSubfolders(ByVal node As TreeNode)
-        For Each subfolder As String In Directory.GetDirectories(node.FullPath & Path.DirectorySeparatorChar).OrderBy(Function(name) name)
-            Dim name As String = Path.GetFileName(subfolder)
-            If Not node.Nodes.ContainsKey(name) Then node.Nodes.Add(name, name)
-        Next
+        Try
+            For Each subfolder As String In Directory.GetDirectories(node.FullPath & Path.DirectorySeparatorChar).OrderBy(Function(name) name)
+                Dim name As String = Path.GetFileName(subfolder)
+                If Not node.Nodes.ContainsKey(name) Then node.Nodes.Add(name, name)
+            Next
+        Catch ex As IOException
+        Catch ex As UnauthorizedAccessException
+        End Try
     End Sub
 
     Private Sub m_Tree_AfterSelect(ByVal sender As Object, ByVal e As TreeViewEventArgs) Handles m_Tree.AfterSelect

@@ -97,10 +97,13 @@ Public Class formPropertyEntry
         m_ModelFileName = m_doc.FullFileName
         ' The drawing path is the model path with its last four characters replaced, so the
         ' extension must be three letters after a dot. For example, "C:\Work\Bracket.ipt" becomes
-        ' "C:\Work\Bracket.idw". A path shorter than four characters throws here.
-        m_DrawingFileName = m_ModelFileName.Substring(0, Len(m_ModelFileName) - 4) & ".idw"
-        ' Dir returns "" when no file matches, which hides the Drawing button.
-        m_DrawingFileNameExist = Dir(m_DrawingFileName, vbNormal)
+        ' "C:\Work\Bracket.idw". A new document that was never saved has no file name and no
+        ' drawing.
+        If m_ModelFileName <> "" Then
+            m_DrawingFileName = m_ModelFileName.Substring(0, Len(m_ModelFileName) - 4) & ".idw"
+            ' Dir returns "" when no file matches, which hides the Drawing button.
+            m_DrawingFileNameExist = Dir(m_DrawingFileName, vbNormal)
+        End If
         If (m_DrawingFileNameExist = "") Then
             cmdCallDrawing.Visible = False
         Else
@@ -251,9 +254,7 @@ Public Class formPropertyEntry
 
         If m_StockNumberProp.Value <> "" Then
             ' A stock number whose expression starts with "=<" is locked against hand editing.
-            ' Only the value is tested for emptiness before taking the first two characters of the
-            ' expression.
-            If m_StockNumberProp.Expression.Substring(0, 2) = "=<" Then
+            If m_StockNumberProp.Expression.StartsWith("=<") Then
                 txtStockNumber.Enabled = False : txtStockNumber.TabStop = False
             Else
                 txtStockNumber.Enabled = True : txtStockNumber.TabStop = True
@@ -461,7 +462,7 @@ Public Class formPropertyEntry
 
         ' The material is set only for a changed, non-empty name. The name must match an entry of
         ' m_doc.Materials, which cbMaterial was filled from.
-        If invApp.ActiveDocumentType = Inventor.DocumentTypeEnum.kPartDocumentObject And cbMaterial.Text <> "" Then
+        If m_doc.DocumentType = Inventor.DocumentTypeEnum.kPartDocumentObject And cbMaterial.Text <> "" Then
             If cbMaterial.Text <> m_MaterialProp.Value Then
                 l_oMat = m_doc.Materials.item(cbMaterial.Text)
                 MsgBox(l_oMat.Name)
@@ -475,11 +476,11 @@ Public Class formPropertyEntry
         If StringDate = "" Then
             Return (DateSerial(1601, 1, 1))
         Else
-            ' With On Error Resume Next, text that CDate cannot parse does not raise. The result
-            ' then keeps the default Date value unless the check below returns.
+            ' With On Error Resume Next, text that CDate cannot parse does not raise; its cast
+            ' error is caught below and the no-date value is returned.
             On Error Resume Next
             SetDateFromString = CDate(StringDate)
-            If TypeOf (Err.GetException) Is DivideByZeroException Then
+            If TypeOf (Err.GetException) Is InvalidCastException Then
                 Return (DateSerial(1601, 1, 1))
             End If
         End If

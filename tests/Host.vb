@@ -28,12 +28,12 @@ Module Host
             .SelectMany(Function(panel) panel.CommandControls).Select(Function(control) control.ControlDefinition).ToList()
     End Function
 
-    ''' <summary>Opens the example file, as the active document, and runs the named button of its ribbon.</summary>
+    ''' <summary>Opens the example file, if one is named, as the active document, and runs the named button of the active document's ribbon.</summary>
     Sub Run(ByVal app As Inventor.Application, ByVal fileName As String, ByVal button As String)
         Dim ribbon As String = "ZeroDoc"
-        If fileName <> "" Then
-            app.Documents.Open(Path.Combine(Workspace, "Alpha", fileName), True)
-            ribbon = If(fileName.EndsWith(".iam"), "Assembly", "Part")
+        If fileName <> "" Then app.Documents.Open(Path.Combine(Workspace, "Alpha", fileName), True)
+        If app.ActiveDocument IsNot Nothing Then
+            ribbon = If(app.ActiveDocumentType = Inventor.DocumentTypeEnum.kAssemblyDocumentObject, "Assembly", "Part")
         End If
         ToolButtons(app, ribbon).Single(Function(definition) definition.DisplayName = button).Execute()
     End Sub

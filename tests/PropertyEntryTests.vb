@@ -76,6 +76,43 @@ Public Class PropertyEntryTests
         Dim reopened As Inventor.Document = New Inventor.Application().Documents.Open(app.ActiveDocument.FullFileName, True)
         Assert.Equal(New Date(1601, 1, 1), Track(reopened, "Creation Time"))
         Assert.Equal(New Date(2026, 3, 1), Track(reopened, "Engr Date Approved"))
+
+        RunModal(Of formPropertyEntry)(app, "Plate.ipt", "iPropEnter",
+            Sub(form)
+                form.txtApprovedDate.Text = "not a date"
+                form.cmdApply.PerformClick()
+            End Sub)
+        Assert.Equal(New Date(1601, 1, 1), Track(app.ActiveDocument, "Engr Date Approved"))
+    End Sub
+
+    <Fact>
+    Sub ANewPartWithAOneCharacterStockNumberLoadsWithoutDrawing()
+        Dim app As Inventor.Application = StartInventor()
+        Dim part As Inventor.Document = app.Documents.Add(Inventor.DocumentTypeEnum.kPartDocumentObject, Path.Combine(Workspace, "Alpha", "Plate.ipt"))
+        part.PropertySets("Design Tracking Properties")("Stock Number").Value = "X"
+        RunModal(Of formPropertyEntry)(app, "", "iPropEnter",
+            Sub(form)
+                Assert.Equal("iPropertys of: Part1", form.Text)
+                Assert.Equal("X", form.txtStockNumber.Text)
+                Assert.True(form.txtStockNumber.Enabled)
+                Assert.False(form.cmdCallDrawing.Visible)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Sub ApplySetsTheMaterialOfAPartEditedInPlace()
+        Dim app As Inventor.Application = StartInventor()
+        app.Documents.Open(Path.Combine(Workspace, "Alpha", "Frame.iam"), True)
+        Dim plate As Inventor.Document = app.Documents.Open(Path.Combine(Workspace, "Alpha", "Plate.ipt"), False)
+        app.ActiveEditDocument = plate
+        RunModal(Of formPropertyEntry)(app, "", "iPropEnter",
+            Sub(form)
+                Assert.True(form.rbPart.Checked)
+                form.cbMaterial.Text = "Aluminium"
+                AnswerMessageBox("OK")
+                form.cmdApply.PerformClick()
+            End Sub)
+        Assert.Equal("Aluminium", Track(plate, "Material"))
     End Sub
 
     <Fact>

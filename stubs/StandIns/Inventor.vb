@@ -64,11 +64,14 @@ Namespace Inventor
             End Get
         End Property
 
-        ''' <summary>The document being edited; here always the active document.</summary>
-        Public ReadOnly Property ActiveEditDocument As Document
+        ''' <summary>The document being edited: the active document, or the component that the host set to edit in place in it.</summary>
+        Public Property ActiveEditDocument As Document
             Get
-                Return Documents.Active
+                Return If(Documents.EditedInPlace, Documents.Active)
             End Get
+            Set(ByVal value As Document)
+                Documents.EditedInPlace = value
+            End Set
         End Property
 
         Public ReadOnly Property ActiveDocumentType As DocumentTypeEnum
@@ -238,12 +241,22 @@ Namespace Inventor
 
     Public Class Documents
         Private ReadOnly m_Loaded As New Dictionary(Of String, Document)
+        Private m_NewCount As Integer
         Friend Active As Document
+        Friend EditedInPlace As Document
 
         ''' <summary>Loads the document file; a visible one becomes the active document.</summary>
         Public Function Open(ByVal FullDocumentName As String, Optional ByVal OpenVisible As Boolean = True) As Document
             Dim document As Document = Load(FullDocumentName)
-            If OpenVisible Then Active = document
+            If OpenVisible Then Active = document : EditedInPlace = Nothing
+            Return document
+        End Function
+
+        ''' <summary>A new document from the template file, with no file name until it is saved and a display name such as "Part1".</summary>
+        Public Function Add(ByVal DocumentType As DocumentTypeEnum, ByVal TemplateFileName As String, Optional ByVal CreateVisible As Boolean = True) As Document
+            m_NewCount += 1
+            Dim document As New Document(Me, TemplateFileName, DocumentType.ToString().Substring(1).Replace("DocumentObject", "") & m_NewCount)
+            If CreateVisible Then Active = document : EditedInPlace = Nothing
             Return document
         End Function
 
@@ -265,11 +278,16 @@ Namespace Inventor
         Private ReadOnly m_Documents As Documents
         Private ReadOnly m_Xml As XElement
         Friend ReadOnly Virtuals As New List(Of VirtualComponentDefinition)
+        Private ReadOnly m_Extension As String
+        Private ReadOnly m_NewName As String
 
-        Friend Sub New(ByVal documents As Documents, ByVal fileName As String)
+        ''' <summary>Loads the file; with a new name, the file is only the template of a new, unsaved document.</summary>
+        Friend Sub New(ByVal documents As Documents, ByVal fileName As String, Optional ByVal newName As String = Nothing)
             m_Documents = documents
             m_Xml = XElement.Load(fileName)
-            FullFileName = fileName
+            m_Extension = Path.GetExtension(fileName).ToLower()
+            m_NewName = newName
+            FullFileName = If(newName Is Nothing, fileName, "")
             PropertySets = New PropertySets(m_Xml)
             ComponentDefinition = New ComponentDefinition(Me, m_Xml)
             For Each material As XElement In m_Xml.<Material>
@@ -292,13 +310,13 @@ Namespace Inventor
 
         Public ReadOnly Property DisplayName As String
             Get
-                Return Path.GetFileName(FullFileName)
+                Return If(m_NewName, Path.GetFileName(FullFileName))
             End Get
         End Property
 
         Public ReadOnly Property DocumentType As DocumentTypeEnum
             Get
-                Select Case Path.GetExtension(FullFileName).ToLower()
+                Select Case m_Extension
                     Case ".ipt" : Return DocumentTypeEnum.kPartDocumentObject
                     Case ".iam" : Return DocumentTypeEnum.kAssemblyDocumentObject
                     Case ".idw" : Return DocumentTypeEnum.kDrawingDocumentObject
