@@ -5,7 +5,7 @@
 Public Class formPropertyEntry
 
 #Region "Property-Varaible"
-    Private m_DocTypeProp As Object
+    Private m_BOMStructureProp As Object
     Private m_inventorApplication As Inventor.Application
 
     Private m_StockNumberProp As Inventor.Property
@@ -70,7 +70,7 @@ Public Class formPropertyEntry
         Dim bRig As Boolean
 
         'Ici se fait la lecture
-        m_DocTypeProp = oCompDef.BOMStructure
+        m_BOMStructureProp = oCompDef.BOMStructure
 
         m_KeywordsProp = oSetPS.Item("Keywords")
         m_CommentsProp = oSetPS.Item("Comments")
@@ -224,15 +224,15 @@ Public Class formPropertyEntry
         ' grpFile visibility. This overrides what the document-type branch above chose; a
         ' purchased part, for example, ends with the rough-cut group hidden. Any value not matched
         ' leaves all five type buttons unchecked, and Apply then writes the default structure.
-        If m_DocTypeProp = 51970 Then
+        If m_BOMStructureProp = Inventor.BOMStructureEnum.kNormalBOMStructure Then
             rbNormal.Checked = True : txtVendor.Visible = False : Label22.Visible = False
-        ElseIf m_DocTypeProp = 51971 Then
+        ElseIf m_BOMStructureProp = Inventor.BOMStructureEnum.kPhantomBOMStructure Then
             rbPhantom.Checked = True : txtVendor.Visible = False : Label22.Visible = False
-        ElseIf m_DocTypeProp = 51972 Then
+        ElseIf m_BOMStructureProp = Inventor.BOMStructureEnum.kReferenceBOMStructure Then
             rbReference.Checked = True : txtVendor.Visible = False : Label22.Visible = False
-        ElseIf m_DocTypeProp = 51973 Then
+        ElseIf m_BOMStructureProp = Inventor.BOMStructureEnum.kPurchasedBOMStructure Then
             rbPurchase.Checked = True : txtVendor.Visible = True : Label22.Visible = True
-        ElseIf m_DocTypeProp = 51974 Then
+        ElseIf m_BOMStructureProp = Inventor.BOMStructureEnum.kInseparableBOMStructure Then
             rbInseparable.Checked = True : txtVendor.Visible = False : Label22.Visible = False
         Else
             rbNormal.Checked = False
