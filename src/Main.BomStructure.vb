@@ -25,7 +25,7 @@ Partial Module Main
         Dim strFinalCode, strFinalField, strFinalField2, strFinalField3, strFinalField4, strFinalField5, strFinalField6, Separator As String
         Dim intFindLenght As Integer
         Dim intRowCount, introwcount3, introwcount5, introwcount7, introwcount8, introwcount9, introwcount10, introwcount12, introwcount13, introwcount14, introwcount15, intcolumn As Integer
-        Dim strtext, strtext2 As Integer
+        Dim intBegCmdPos, intEndCmdPos As Integer
         Dim strtextout As String
         Dim linkPath As Object
 
@@ -306,13 +306,13 @@ Partial Module Main
                 ' The value is taken from BOM column 21 after the "|ES" marker. If no "|" follows,
                 ' InStr returns 0, the length test fails and column 10 stays empty.
                 If InStr(oSheet1.Cells(introwcount3, 21).Value, "ES") > 0 Then
-                    strtext = InStr(oSheet1.Cells(introwcount3, 21).Value, "|ES")
-                    If strtext > 0 Then
+                    intBegCmdPos = InStr(oSheet1.Cells(introwcount3, 21).Value, "|ES")
+                    If intBegCmdPos > 0 Then
                         ' The search starts one past the marker so that the marker's own "|" is
                         ' not found.
-                        strtext2 = InStr((strtext + 1), oSheet1.Cells(introwcount3, 21).Value, "|")
-                        If strtext2 - (strtext + 4) > 0 Then
-                            strtextout = Mid(oSheet1.Cells(introwcount3, 21).Value, strtext + 4, strtext2 - (strtext + 4))
+                        intEndCmdPos = InStr((intBegCmdPos + 1), oSheet1.Cells(introwcount3, 21).Value, "|")
+                        If intEndCmdPos - (intBegCmdPos + 4) > 0 Then
+                            strtextout = Mid(oSheet1.Cells(introwcount3, 21).Value, intBegCmdPos + 4, intEndCmdPos - (intBegCmdPos + 4))
                             oSheet13.Cells(introwcount3, 10).Value = strtextout
                         End If
                     End If
@@ -337,11 +337,11 @@ Partial Module Main
                 oSheet14.Cells(introwcount3, 9).Value = oSheet1.Cells(introwcount3, 17).Value
                 ' Same extraction as in the external-step list, using the "|PA" marker.
                 If InStr(oSheet1.Cells(introwcount3, 21).Value, "PA") > 0 Then
-                    strtext = InStr(oSheet1.Cells(introwcount3, 21).Value, "|PA")
-                    If strtext > 0 Then
-                        strtext2 = InStr((strtext + 1), oSheet1.Cells(introwcount3, 21).Value, "|")
-                        If strtext2 - (strtext + 4) > 0 Then
-                            strtextout = Mid(oSheet1.Cells(introwcount3, 21).Value, strtext + 4, strtext2 - (strtext + 4))
+                    intBegCmdPos = InStr(oSheet1.Cells(introwcount3, 21).Value, "|PA")
+                    If intBegCmdPos > 0 Then
+                        intEndCmdPos = InStr((intBegCmdPos + 1), oSheet1.Cells(introwcount3, 21).Value, "|")
+                        If intEndCmdPos - (intBegCmdPos + 4) > 0 Then
+                            strtextout = Mid(oSheet1.Cells(introwcount3, 21).Value, intBegCmdPos + 4, intEndCmdPos - (intBegCmdPos + 4))
                             oSheet14.Cells(introwcount3, 10).Value = strtextout
                         End If
                     End If

@@ -154,8 +154,8 @@ Public Class formPropertyEntry
                 Dim endCmdPos As Integer
                 endCmdPos = InStr(begCmdPos + 1, m_CommentsProp.Value, "|")
                 If endCmdPos - (begCmdPos + 4) > 0 Then
-                    Dim filepath As String = Mid(m_CommentsProp.Value, begCmdPos + 4, endCmdPos - (begCmdPos + 4))
-                    txtMADesc.Text = filepath
+                    Dim stepDesc As String = Mid(m_CommentsProp.Value, begCmdPos + 4, endCmdPos - (begCmdPos + 4))
+                    txtMADesc.Text = stepDesc
                 End If
             End If
         Else
@@ -173,8 +173,8 @@ Public Class formPropertyEntry
                 Dim endCmdPos As Integer
                 endCmdPos = InStr(begCmdPos + 1, m_CommentsProp.Value, "|")
                 If endCmdPos - (begCmdPos + 4) > 0 Then
-                    Dim filepath As String = Mid(m_CommentsProp.Value, begCmdPos + 4, endCmdPos - (begCmdPos + 4))
-                    txtWEDesc.Text = filepath
+                    Dim stepDesc As String = Mid(m_CommentsProp.Value, begCmdPos + 4, endCmdPos - (begCmdPos + 4))
+                    txtWEDesc.Text = stepDesc
                 End If
             End If
         Else
@@ -192,8 +192,8 @@ Public Class formPropertyEntry
                 Dim endCmdPos As Integer
                 endCmdPos = InStr(begCmdPos + 1, m_CommentsProp.Value, "|")
                 If endCmdPos - (begCmdPos + 4) > 0 Then
-                    Dim filepath As String = Mid(m_CommentsProp.Value, begCmdPos + 4, endCmdPos - (begCmdPos + 4))
-                    txtESDesc.Text = filepath
+                    Dim stepDesc As String = Mid(m_CommentsProp.Value, begCmdPos + 4, endCmdPos - (begCmdPos + 4))
+                    txtESDesc.Text = stepDesc
                 End If
             End If
         Else
@@ -211,8 +211,8 @@ Public Class formPropertyEntry
                 Dim endCmdPos As Integer
                 endCmdPos = InStr(begCmdPos + 1, m_CommentsProp.Value, "|")
                 If endCmdPos - (begCmdPos + 4) > 0 Then
-                    Dim filepath As String = Mid(m_CommentsProp.Value, begCmdPos + 4, endCmdPos - (begCmdPos + 4))
-                    txtPADesc.Text = filepath
+                    Dim stepDesc As String = Mid(m_CommentsProp.Value, begCmdPos + 4, endCmdPos - (begCmdPos + 4))
+                    txtPADesc.Text = stepDesc
                 End If
             End If
         Else
