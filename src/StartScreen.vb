@@ -21,7 +21,7 @@ Public Class StartScreen
 
 
         ' Must run before UpdateDirList, which calls dirListBox.Open on the object created here.
-        otherstuff()
+        CreateDirListBox()
 
         ' The application that the host handed to the add-in's Activate.
         oInventorApplication = AddinGlobal.InventorApp
@@ -123,7 +123,7 @@ Public Class StartScreen
 
     End Sub
 
-    Private Sub otherstuff()
+    Private Sub CreateDirListBox()
         dirListBox = New clsDirListBox(imIndex)
         'Make the DirListBox the correct size and visible.
         Me.Controls.Add(dirListBox.TreeViewControl)
@@ -247,10 +247,10 @@ Public Class StartScreen
     Private Sub ShowiProp(ByVal CurrentFileName As String)
         If System.IO.File.Exists(CurrentFileName) Then
             ' Opened without showing it, so the active document stays as it is.
-            Dim BB As Document = oInventorApplication.Documents.Open(CurrentFileName, False)
+            Dim oDocument As Document = oInventorApplication.Documents.Open(CurrentFileName, False)
             txtFileName.Text = CurrentFileName
-            txtDescription.Text = BB.PropertySets.Item("Design Tracking Properties").Item("Description").Value
-            txtPartNumber.Text = BB.PropertySets.Item("Design Tracking Properties").Item("Part Number").Value
+            txtDescription.Text = oDocument.PropertySets.Item("Design Tracking Properties").Item("Description").Value
+            txtPartNumber.Text = oDocument.PropertySets.Item("Design Tracking Properties").Item("Part Number").Value
         End If
     End Sub
 
