@@ -3,17 +3,17 @@
 ''' </summary>
 Public Class ButtonActions
 
-    Public Shared Sub Button1_Execute()
+    Public Shared Sub StartScreen_Execute()
         Dim screen As New StartScreen
         screen.ShowDialog()
     End Sub
 
-    Public Shared Sub Button2_Execute()
+    Public Shared Sub iPropEnter_Execute()
         Dim propertyEntry As New formPropertyEntry
         propertyEntry.ShowDialog()
     End Sub
 
-    Public Shared Sub Button3_Execute()
+    Public Shared Sub BOMtoExcel_Execute()
         PushBOMtoEXCEL()
     End Sub
 

@@ -43,7 +43,7 @@ Public Class LanraVia
                                        ButtonDisplayEnum.kDisplayTextInLearningMode)
 
             StartScreen.SetBehavior(True, True, True)
-            StartScreen.Execute = AddressOf ButtonActions.Button1_Execute
+            StartScreen.Execute = AddressOf ButtonActions.StartScreen_Execute
 
 
             Dim iPropEnter As New InventorButton("iPropEnter", _
@@ -55,7 +55,7 @@ Public Class LanraVia
                                        ButtonDisplayEnum.kDisplayTextInLearningMode)
 
             iPropEnter.SetBehavior(True, True, True)
-            iPropEnter.Execute = AddressOf ButtonActions.Button2_Execute
+            iPropEnter.Execute = AddressOf ButtonActions.iPropEnter_Execute
 
             Dim BOMtoExcel As New InventorButton("BOMtoExcel", _
                                        "LanraVia.Button_" & System.Guid.NewGuid.ToString, _
@@ -66,7 +66,7 @@ Public Class LanraVia
                                        ButtonDisplayEnum.kDisplayTextInLearningMode)
 
             BOMtoExcel.SetBehavior(True, True, True)
-            BOMtoExcel.Execute = AddressOf ButtonActions.Button3_Execute
+            BOMtoExcel.Execute = AddressOf ButtonActions.BOMtoExcel_Execute
 
 
             ' Panels and controls are only placed when loaded1stTime is True. On other activations
